@@ -126,12 +126,34 @@ Public Class clsCommMC30
             ' or busy port, gives False.
             If Me.IsOpen Then Return True
             Open()
+            ' Mono's SerialPort never raises DataReceived, so a thread reads in its place.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then
+                Dim th As New Threading.Thread(AddressOf PollReceived)
+                th.IsBackground = True
+                th.Start()
+            End If
             Return True
         Catch ex As Exception
         End Try
         Return False
     End Function
 
+
+    ''' <summary>
+    ''' Runs while the port is open and ends quietly once it is closed.
+    ''' </summary>
+    Private Sub PollReceived()
+        Try
+            Do While Me.IsOpen
+                If Me.BytesToRead > 0 Then
+                    _port_DataReceived(Me, Nothing)
+                Else
+                    Threading.Thread.Sleep(5)
+                End If
+            Loop
+        Catch ex As Exception
+        End Try
+    End Sub
 
     Private _buff(MAX_RECV) As Byte
     Private _readed As Integer
