@@ -11,6 +11,8 @@ Public Class frmPreview
         If (PrintDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK) Then
             ' ResetPage is raised just before Print, so its handlers run ahead of the print pass.
             RaiseEvent ResetPage()
+            ' The preview leaves its own controller on the document, which would print into it again.
+            preview.Document.PrintController = New Printing.StandardPrintController
             preview.Document.Print()
             Me.Close()
         End If
