@@ -127,6 +127,14 @@ Public Module Ui
         Return Function() text
     End Function
 
+    ''' <summary>Fills the next file dialog (a form of Mono's own) with the path and confirms it.</summary>
+    Public Sub AnswerFileDialog(file As String)
+        OnModal(Of Form)(Sub(f)
+                             f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                             f.Controls.OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                         End Sub)
+    End Sub
+
     Public Function Field(obj As Object, name As String) As Object
         Return obj.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(obj)
     End Function
