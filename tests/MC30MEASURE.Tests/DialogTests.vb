@@ -42,9 +42,7 @@ Partial Public Class DialogTests
         Using peer As New Peer, fm As frmMain = Connect(peer)
             ' Polls go unanswered here, so that no poll's reply stands for the settings' reply.
             peer.Answer = Function(f) If(f(1) = 1 AndAlso f(4) = 3, Peer.Frame(1, Ascii(Chr(3) & "0210101")), If(f(1) = 3, Peer.Frame(3, 0), Nothing))
-            Dim old() As Byte = Nothing
-            Do While peer.Frames.TryTake(old)
-            Loop
+            peer.Drain()
             peer.NextFrame(1)
             Dim box As Func(Of String) = Nothing
             Dim read() As Boolean = Nothing

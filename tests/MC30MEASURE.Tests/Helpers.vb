@@ -80,6 +80,13 @@ Public Class Peer
         Return Nothing
     End Function
 
+    ''' <summary>Forgets the frames received so far.</summary>
+    Public Sub Drain()
+        Dim f() As Byte = Nothing
+        Do While Frames.TryTake(f)
+        Loop
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _port.Close()
         _socat.Kill()
