@@ -23,6 +23,7 @@ Module Meter
     Dim _calb() As Single = {1.0F, 0.0F, 1.0F, 0.0F}
     Dim _vbat As UInt16 = 100
     Dim _log As Boolean
+    Dim _restart As Boolean
     Dim _screen As String = "MC-30"
     Dim _last As String = ""
 
@@ -120,11 +121,15 @@ Module Meter
                 Send(cmd, Lcd())
             Case &H12
                 Dim g() As Single = {BitConverter.ToSingle(p, 0), BitConverter.ToSingle(p, 4), BitConverter.ToSingle(p, 8)}
-                If g.Any(Function(v) v <> 0) Then _pid = g
+                If g.Any(Function(v) v <> 0) Then
+                    _pid = g
+                    _restart = True
+                End If
                 Console.WriteLine("pid: {0} P {1} I {2} D {3}", If(g.Any(Function(v) v <> 0), "set", "read"), _pid(0), _pid(1), _pid(2))
                 Send(cmd, _pid.SelectMany(Function(v) BitConverter.GetBytes(v)).ToArray())
             Case &H13
                 _log = p(0) = 1
+                _restart = _log
                 Console.WriteLine("pid log: {0}", If(_log, "on", "off"))
             Case &H14
                 If (p(0) And 1) <> 0 Then _sv = BitConverter.ToUInt16(p, 1)
@@ -182,20 +187,31 @@ Module Meter
         Return pages
     End Function
 
-    ''' <summary>While the log is on, a PID loop steers toward the calibration SV with the stored gains.</summary>
+    ''' <summary>
+    ''' While the log is on, a PID loop steers toward the calibration SV with the stored gains. It
+    ''' starts again from rest when the log is switched on, the gains change, and every 4 s.
+    ''' </summary>
     Sub PidLog()
         Dim x, integ, prev As Double
+        Dim frames As Integer
         Do
             Threading.Thread.Sleep(250)
             If Not _log Then Continue Do
             Dim recs As New List(Of Byte)
             SyncLock _lock
+                frames += 1
+                If _restart OrElse frames Mod 16 = 0 Then
+                    x = 0
+                    integ = 0
+                    prev = 0
+                    _restart = False
+                End If
                 For i As Integer = 1 To 50
                     Dim e As Double = (_sv - x) / 65535
                     integ += e
                     Dim mv As Double = Math.Max(0, Math.Min(&HFFF, (_pid(0) * e + _pid(1) * integ + _pid(2) * (e - prev)) * &HFFF))
                     prev = e
-                    x += (mv / &HFFF * 65535 - x) * 0.1
+                    x += (mv / &HFFF * 65535 - x) * 0.05
                     recs.AddRange(BitConverter.GetBytes(CUShort(x)))
                     recs.AddRange(BitConverter.GetBytes(CUShort(mv)))
                     recs.AddRange(BitConverter.GetBytes(_sv))
