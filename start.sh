@@ -8,8 +8,7 @@ port=${MC30_PORT:-/dev/ttyUSB0}
 sh stubs/build.sh
 dotnet build -v q src/MC30MEASURE.vbproj
 dotnet build -v q stubs/MC30Meter/MC30Meter.vbproj
-pgrep -x cupsd >/dev/null || { cupsd; sleep 1; }
-lpstat -p PDF >/dev/null 2>&1 || { lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd; lpadmin -d PDF; }
+sh stubs/printer.sh
 export LD_LIBRARY_PATH=$PWD/stubs/lib LD_PRELOAD=$PWD/stubs/lib/libptyioctl.so MONO_IOMAP=all
 socat pty,raw,echo=0,link="$port" pty,raw,echo=0,link=/tmp/mc30-meter &
 trap 'kill $(jobs -p) 2>/dev/null' EXIT

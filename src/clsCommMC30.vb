@@ -162,6 +162,7 @@ Public Class clsCommMC30
     ''' <summary>
     ''' This runs on the SerialPort event thread, not the UI thread. OnData, OnLcd and OnPIDLog are
     ''' raised from here, so UI handlers must marshal back themselves.
+    ''' On Mono, PollReceived's thread calls it instead.
     ''' </summary>
     Private Sub _port_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs)
         ' Bytes left over from a frame that stalled for more than RECV_TIMEOUT ms are dropped, so

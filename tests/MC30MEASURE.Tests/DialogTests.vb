@@ -4,20 +4,11 @@ Imports MC30_MEASURE
 
 ''' <summary>The dialogs that set up the meter, opened from frmMain's menu as the program opens them.</summary>
 Partial Public Class DialogTests
-    Shared Function Ascii(s As String) As Byte()
-        Return Encoding.ASCII.GetBytes(s)
-    End Function
-
-    ''' <summary>Answers polls, and each command of the list with a one-byte result.</summary>
-    Shared Function Results(ParamArray cmds() As Byte) As Func(Of Byte(), Byte())
-        Return Function(f) If(f(1) = 1 AndAlso f(4) = 1, Peer.Frame(1, 1), If(cmds.Contains(f(1)), Peer.Frame(f(1), 0), Nothing))
-    End Function
-
     <Fact>
     Sub FactorySettings()
         File.WriteAllText(Path.Combine(Path.GetDirectoryName(IniApp), "MC30_Factory.ini"), "[Setup]" & vbLf & "Type=1" & vbLf & "A=2" & vbLf)
         Using peer As New Peer, fm As frmMain = Connect(peer)
-            peer.Answer = Results(3, 5, 6)
+            peer.Answer = Function(f) If(f(1) = 1, Peer.Frame(1, 1), If(f(1) = 3 OrElse f(1) = 5 OrElse f(1) = 6, Peer.Frame(f(1), 0), Nothing))
             Dim items() As String = Nothing
             Dim box As Func(Of String) = Nothing
             OnModal(Of frmFactSetup)(Sub(d)
@@ -41,7 +32,7 @@ Partial Public Class DialogTests
     Sub UserSettings()
         Using peer As New Peer, fm As frmMain = Connect(peer)
             ' Polls go unanswered here, so that no poll's reply stands for the settings' reply.
-            peer.Answer = Function(f) If(f(1) = 1 AndAlso f(4) = 3, Peer.Frame(1, Ascii(Chr(3) & "0210101")), If(f(1) = 3, Peer.Frame(3, 0), Nothing))
+            peer.Answer = Function(f) If(f(1) = 1 AndAlso f(4) = 3, Peer.Frame(1, Encoding.ASCII.GetBytes(Chr(3) & "0210101")), If(f(1) = 3, Peer.Frame(3, 0), Nothing))
             peer.Drain()
             peer.NextFrame(1)
             Dim box As Func(Of String) = Nothing
