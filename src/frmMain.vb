@@ -303,10 +303,11 @@ Public Class frmMain
                 sr.ReadLine()  'column
 
                 Do While Not sr.EndOfStream
-                    values = sr.ReadLine().Split(New Char() {","c})
+                    ' At most seven fields: Note, the last, keeps any commas that were typed in it.
+                    values = sr.ReadLine().Split(New Char() {","c}, 7)
 
-                    ' Fields after the seventh are ignored.
-                    Dim num As Integer = If(values.Count < 6, values.Count, 6)
+                    ' A line with fewer fields fills only the first columns.
+                    Dim num As Integer = If(values.Count < 7, values.Count - 1, 6)
                     Dim row As Integer = dgv.Rows.Add
                     For i As Integer = 0 To num
                         dgv.Item(i, row).Value = values(i)

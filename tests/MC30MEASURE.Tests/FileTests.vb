@@ -53,8 +53,14 @@ Public Class FileTests
             Assert.Equal({"1,   10.23,mV/m/s2,12.34,V,2026/12/16 10:20:30,メモ", "2,    9.87,pC/G,,,2026/12/16 10:21:00,"}, Rows(fm))
             Assert.Equal("MC-30データ転送 - " & good, fm.Text)
 
+            ' A short line fills its first columns; a file that another program holds open can't be read.
+            Dim shortLine As String = NewFile(HEADER, "1,10.23")
             Dim box As Func(Of String) = AnswerBox(True)
-            Drop(fm, NewFile(HEADER, "1,10.23"))
+            Drop(fm, shortLine)
+            Assert.Equal({"1,10.23,,,,,"}, Rows(fm))
+            Using New FileStream(shortLine, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                Drop(fm, shortLine)
+            End Using
             Assert.Equal("ファイルが正しく読み込めませんでした", box())
             Assert.Equal(0, fm.dgv.RowCount)
             Assert.EndsWith(" - 新規作成", fm.Text)
@@ -66,10 +72,12 @@ Public Class FileTests
         Dim file As String = NewFile(HEADER, "1,   10.23,mV/m/s2,12.34,V,2026/12/16 10:20:30,")
         Using fm As frmMain = Shown()
             Drop(fm, file)
-            fm.dgv.Item(6, 0).Value = "センサーA"
+            fm.dgv.Item(6, 0).Value = "センサーA, 左"
             fm.menuFileSave.PerformClick()
-            Assert.Equal(HEADER & vbLf & "1,   10.23,mV/m/s2,12.34,V,2026/12/16 10:20:30,センサーA" & vbLf, IO.File.ReadAllText(file, SJIS).Replace(vbCr, ""))
+            Assert.Equal(HEADER & vbLf & "1,   10.23,mV/m/s2,12.34,V,2026/12/16 10:20:30,センサーA, 左" & vbLf, IO.File.ReadAllText(file, SJIS).Replace(vbCr, ""))
             Assert.False(CBool(Field(fm, "_modify")))
+            Drop(fm, file)
+            Assert.Equal("センサーA, 左", fm.dgv.Item(6, 0).Value)
 
             Dim copy As String = file & ".copy.csv"
             AnswerFileDialog(copy)
