@@ -292,9 +292,10 @@ Public Class clsCommMC30
     ''' <summary>
     ''' Only one request can be awaited at a time, because a second call overwrites _waitRes.
     ''' Application.DoEvents keeps the UI pumping while this spins until the reply or the timeout.
+    ''' The caller sets _waitRes to cmd before it writes the request, so a reply that is handled
+    ''' before this call still counts.
     ''' </summary>
     Private Function WaitRes(cmd As Byte, Optional timeout As Integer = WAIT_RES)
-        _waitRes = cmd
         Dim sw As Stopwatch = Stopwatch.StartNew
         Do While sw.ElapsedMilliseconds < timeout
             If _waitRes = 0 Then
@@ -315,6 +316,7 @@ Public Class clsCommMC30
 
     Private Function ReqResDReq(type As Integer) As Boolean
         Try
+            _waitRes = CMD_DREQ
             SendDReq(type)
             Return WaitRes(CMD_DREQ, WAIT_RES)
         Catch ex As Exception
@@ -332,6 +334,7 @@ Public Class clsCommMC30
             buff(4) = sokutei_tani
             buff(buff.Length - 2) = CalcCSum(buff)
             buff(buff.Length - 1) = ETX
+            _waitRes = CMD_FACT
             Me.Write(buff, 0, buff.Length)
 
             Return WaitRes(CMD_FACT, WAIT_RES)
@@ -358,6 +361,7 @@ Public Class clsCommMC30
             buff(10) = bl
             buff(buff.Length - 2) = CalcCSum(buff)
             buff(buff.Length - 1) = ETX
+            _waitRes = CMD_SETUP
             Me.Write(buff, 0, buff.Length)
 
             Return WaitRes(CMD_SETUP, WAIT_RES)
@@ -383,6 +387,7 @@ Public Class clsCommMC30
             buff(9) = CByte(dt.Second)
             buff(buff.Length - 2) = CalcCSum(buff)
             buff(buff.Length - 1) = ETX
+            _waitRes = CMD_DATETIME
             Me.Write(buff, 0, buff.Length)
 
             Return WaitRes(CMD_DATETIME, WAIT_RES)
@@ -401,6 +406,7 @@ Public Class clsCommMC30
             Buffer.BlockCopy(BitConverter.GetBytes(size), 0, buff, 2, 2)
             buff(buff.Length - 2) = CalcCSum(buff)
             buff(buff.Length - 1) = ETX
+            _waitRes = CMD_MCLEAR
             Me.Write(buff, 0, buff.Length)
             ' Memory clear gets a longer wait (WAIT_RES_MCLEAR) than other requests.
             Return WaitRes(CMD_MCLEAR, WAIT_RES_MCLEAR)
@@ -412,7 +418,10 @@ Public Class clsCommMC30
     '=========================================================
 
 
-    Public Sub SendPIDLog(enable As Boolean)
+    ''' <summary>
+    ''' False when the request could not be written, e.g. to a closed port.
+    ''' </summary>
+    Public Function SendPIDLog(enable As Boolean) As Boolean
         Try
             Dim buff(6) As Byte
             Dim size As UInt16 = 1
@@ -424,10 +433,12 @@ Public Class clsCommMC30
             buff(buff.Length - 2) = CalcCSum(buff)
             buff(buff.Length - 1) = ETX
             Me.Write(buff, 0, buff.Length)
+            Return True
         Catch ex As Exception
 
         End Try
-    End Sub
+        Return False
+    End Function
     Public Function ReqResPID(p As Single, i As Single, d As Single) As Boolean
         Try
             Dim buff(17) As Byte
@@ -440,6 +451,7 @@ Public Class clsCommMC30
             Buffer.BlockCopy(BitConverter.GetBytes(d), 0, buff, 12, 4)
             buff(buff.Length - 2) = CalcCSum(buff)
             buff(buff.Length - 1) = ETX
+            _waitRes = CMD_PID
             Me.Write(buff, 0, buff.Length)
             Return WaitRes(CMD_PID, WAIT_RES)
         Catch ex As Exception
@@ -466,6 +478,7 @@ Public Class clsCommMC30
             Buffer.BlockCopy(BitConverter.GetBytes(vbat_lvl), 0, buff, 23, 2)
             buff(buff.Length - 2) = CalcCSum(buff)
             buff(buff.Length - 1) = ETX
+            _waitRes = CMD_CALB
             Me.Write(buff, 0, buff.Length)
             Return WaitRes(CMD_CALB, WAIT_RES)
         Catch ex As Exception

@@ -18,7 +18,10 @@ Public Class frmPID
         ' The log handler is attached only after a successful read, so a failed load never
         ' subscribes. FormClosing detaches it again.
         AddHandler comm.OnPIDLog, AddressOf comm_OnPIDLog
-        comm.SendPIDLog(True)
+        If comm.SendPIDLog(True) = False Then
+            MessageBox.Show("通信エラーが発生しました")
+            Me.Close()
+        End If
     End Sub
 
     Private Sub btnPID_Click(sender As Object, e As EventArgs) Handles btnPID.Click
@@ -112,6 +115,8 @@ Public Class frmPID
                 g.DrawString(String.Format("AD1: {0} - {1} ({2})", minAD2, maxAD2, maxAD2 - minAD2), _
                              Me.Font, Brushes.Yellow, 10.0F, 30.0F)
             End Using  'Graphics
+            ' The previous batch's bitmap is released as this one replaces it.
+            If picPID.Image IsNot Nothing Then picPID.Image.Dispose()
             picPID.Image = bmp
         Catch ex As Exception
 
