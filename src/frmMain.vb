@@ -307,7 +307,7 @@ Public Class frmMain
                     values = sr.ReadLine().Split(New Char() {","c}, 7)
 
                     ' A line with fewer fields fills only the first columns.
-                    Dim num As Integer = If(values.Count < 7, values.Count - 1, 6)
+                    Dim num As Integer = values.Count - 1
                     Dim row As Integer = dgv.Rows.Add
                     For i As Integer = 0 To num
                         dgv.Item(i, row).Value = values(i)

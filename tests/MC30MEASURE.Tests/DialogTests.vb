@@ -3,7 +3,7 @@ Imports System.Text
 Imports MC30_MEASURE
 
 ''' <summary>The dialogs that set up the meter, opened from frmMain's menu as the program opens them.</summary>
-Partial Public Class DialogTests
+Public Class DialogTests
     <Fact>
     Sub FactorySettings()
         File.WriteAllText(Path.Combine(Path.GetDirectoryName(IniApp), "MC30_Factory.ini"), "[Setup]" & vbLf & "Type=1" & vbLf & "A=2" & vbLf)
@@ -87,8 +87,7 @@ Partial Public Class DialogTests
             Assert.Equal(Peer.Frame(&H13, 0), peer.NextFrame(&H13))
         End Using
     End Sub
-End Class
-Partial Class DialogTests
+
     <Fact>
     Sub Calibration()
         Using peer As New Peer, fm As frmMain = Connect(peer)
@@ -136,8 +135,7 @@ Partial Class DialogTests
     Sub MeasuringUnit()
         Using peer As New Peer
             peer.Answer = Function(f) If(f(1) = 1 AndAlso f(4) = 2, Peer.Frame(1, 2, Asc("1")), If(f(1) = 2, Peer.Frame(2, 0), Nothing))
-            Dim comm As New clsCommMC30 With {.PortName = peer.PortName}
-            Assert.True(comm.OpenMC30())
+            Dim comm As clsCommMC30 = CommTests.Open(peer)
             Assert.True(comm.ReqResDReqFact())
             Assert.Equal(1, comm.SOKUTEI_TANI)
             Assert.Equal(Peer.Frame(1, 2, 0), peer.NextFrame(1))
