@@ -14,12 +14,11 @@ Public Class clsIniFile
     Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
 
     Public Shared Function GetString(ByVal szSection As String, ByVal szKey As String, ByVal szDefault As String, ByVal szFile As String) As String
-        Dim nRet As Integer
         ' Values over 1023 characters come back truncated.
         Dim szBuffer As New StringBuilder(1024)
 
         ' A missing key or file yields szDefault, with no error raised.
-        nRet = GetPrivateProfileString(szSection, szKey, szDefault, szBuffer, szBuffer.Capacity, szFile)
+        GetPrivateProfileString(szSection, szKey, szDefault, szBuffer, szBuffer.Capacity, szFile)
         GetString = szBuffer.ToString
     End Function
 
@@ -28,10 +27,9 @@ Public Class clsIniFile
     End Function
 
     Public Shared Sub WriteString(ByVal szSection As String, ByVal szKey As String, ByVal szWrite As String, ByVal szFile As String)
-        Dim nRet As Integer
         ' A Nothing key removes the whole section, and Nothing for szWrite removes the key.
         ' Failures go unreported.
-        nRet = WritePrivateProfileString(szSection, szKey, szWrite, szFile)
+        WritePrivateProfileString(szSection, szKey, szWrite, szFile)
     End Sub
 
 End Class
