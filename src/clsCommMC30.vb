@@ -295,7 +295,7 @@ Public Class clsCommMC30
     ''' The caller sets _waitRes to cmd before it writes the request, so a reply that is handled
     ''' before this call still counts.
     ''' </summary>
-    Private Function WaitRes(cmd As Byte, Optional timeout As Integer = WAIT_RES)
+    Private Function WaitRes(cmd As Byte, Optional timeout As Integer = WAIT_RES) As Boolean
         Dim sw As Stopwatch = Stopwatch.StartNew
         Do While sw.ElapsedMilliseconds < timeout
             If _waitRes = 0 Then
@@ -560,7 +560,7 @@ Public Class clsCommMC30
                     If _buff(15) = AscW("0"c) Then
                         ' Four ASCII digits in hundredths of a volt, e.g. "1234" gives "12.34".
                         If Double.TryParse(Encoding.ASCII.GetString(_buff, 23, 4), val1) Then
-                            ret.bias = (Double.Parse(val1) / 100).ToString("F2")
+                            ret.bias = (val1 / 100).ToString("F2")
 
                         Else
                             ret.bias = "---"
@@ -607,8 +607,8 @@ Public Class clsCommMC30
             For y As Integer = 0 To BMH - 1
                 For x As Integer = 0 To BMW - 1
                     ' A set bit becomes palette index 1 (white). A clear bit stays 0 (black).
-                    If (buff(4 + x + CInt((y \ 8)) * BMW)) And bitbase(y Mod 8) Then
-                        bmbuff(CInt(CInt(x \ 8)) + y * BMWBYTES) += infbase(x Mod 8)
+                    If (buff(4 + x + (y \ 8) * BMW)) And bitbase(y Mod 8) Then
+                        bmbuff((x \ 8) + y * BMWBYTES) += infbase(x Mod 8)
                     End If
                 Next
             Next
