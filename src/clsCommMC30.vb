@@ -105,7 +105,6 @@ Public Class clsCommMC30
     Private Const RECV_TIMEOUT As Integer = 1000
     Private Const WAIT_RES As Integer = 500
     Private Const WAIT_RES_MCLEAR As Integer = 3000
-    Private Const MAX_EMU_BTN As Integer = 2
 
     Private _bm As Bitmap
 
@@ -261,7 +260,7 @@ Public Class clsCommMC30
     ''' closed port reaches the caller.
     ''' </summary>
     Private Sub SendBtn(no As Integer)
-        Dim buff(MAX_EMU_BTN + 4) As Byte
+        Dim buff(6) As Byte
         Dim size As UInt16 = 1
         buff(0) = STX
         buff(1) = CMD_SW
@@ -275,8 +274,8 @@ Public Class clsCommMC30
 
     Public Sub SendDReq(Optional type As Integer = CMD_DREQ_MEAS)
         ' Payload is 2 bytes: data-request type and the UnlockCui flag. Frame length is 2 + 6 = 8.
-        Dim buff(MAX_EMU_BTN + 5) As Byte
-        Dim size As UInt16 = MAX_EMU_BTN
+        Dim buff(7) As Byte
+        Dim size As UInt16 = 2
         buff(0) = STX
         buff(1) = CMD_DREQ
         Buffer.BlockCopy(BitConverter.GetBytes(size), 0, buff, 2, 2)
