@@ -22,7 +22,7 @@ Public Class frmCalb
     Private Sub frmCalb_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' comm must be set before the form loads, or this throws. The boxes below show comm's
         ' CALB_ properties as they stand after this call.
-        If Not comm.ReqResCALB(0, 0, 0, 0, 0, 0, 0) Then
+        If Not comm.ReqResCALB(clsCommMC30.CALIB_GET, 0, 0, 0, 0, 0, 0) Then
             MessageBox.Show("通信エラーが発生しました")
             ' Exit Sub keeps the boxes from being filled after a failed read.
             Me.Close()
@@ -41,9 +41,9 @@ Public Class frmCalb
 
         ' UInt16 takes 0 to 65535 only, so "-1" or "70000" give the input error.
         If UInt16.TryParse(txtPID_SV.Text, v) Then
-            ' The first argument picks the group: 1, 2, 4 and 8 in the button handlers, and 15
-            ' (1+2+4+8) for all at once. Slots of the other groups are passed as 0.
-            If comm.ReqResCALB(1, v, 0, 0, 0, 0, 0) Then
+            ' The first argument picks the group by its CALIB_SET_ flag, and all four flags update
+            ' every group at once. Slots of the other groups are passed as 0.
+            If comm.ReqResCALB(clsCommMC30.CALIB_SET_SV, v, 0, 0, 0, 0, 0) Then
                 MessageBox.Show("更新しました")
             Else
                 MessageBox.Show("通信エラーが発生しました")
@@ -61,7 +61,7 @@ Public Class frmCalb
         ' setting. Both boxes must parse or nothing is sent.
         If Single.TryParse(txtPreampGan.Text, gain) AndAlso _
             Single.TryParse(txtPreampOffset.Text, offset) Then
-            If comm.ReqResCALB(2, 0, gain, offset, 0, 0, 0) Then
+            If comm.ReqResCALB(clsCommMC30.CALIB_SET_PREAMP, 0, gain, offset, 0, 0, 0) Then
                 MessageBox.Show("更新しました")
             Else
                 MessageBox.Show("通信エラーが発生しました")
@@ -77,7 +77,7 @@ Public Class frmCalb
 
         If Single.TryParse(txtChargeGain.Text, gain) AndAlso _
             Single.TryParse(txtChargeOffset.Text, offset) Then
-            If comm.ReqResCALB(4, 0, 0, 0, gain, offset, 0) Then
+            If comm.ReqResCALB(clsCommMC30.CALIB_SET_CHARGE, 0, 0, 0, gain, offset, 0) Then
                 MessageBox.Show("更新しました")
             Else
                 MessageBox.Show("通信エラーが発生しました")
@@ -91,7 +91,7 @@ Public Class frmCalb
         Dim v As UInt16
 
         If UInt16.TryParse(txtVBAT_LVL.Text, v) Then
-            If comm.ReqResCALB(8, 0, 0, 0, 0, 0, v) Then
+            If comm.ReqResCALB(clsCommMC30.CALIB_SET_VBAT, 0, 0, 0, 0, 0, v) Then
                 MessageBox.Show("更新しました")
             Else
                 MessageBox.Show("通信エラーが発生しました")
@@ -176,7 +176,9 @@ Public Class frmCalb
             Single.TryParse(txtChargeGain.Text, vChargeGain) AndAlso _
             Single.TryParse(txtChargeOffset.Text, vChargeOffset) AndAlso _
             UInt16.TryParse(txtVBAT_LVL.Text, vVBAT_LVL) Then
-            If comm.ReqResCALB(15, vID, vPreAmpGain, vPreAmpOffset, _
+            If comm.ReqResCALB(clsCommMC30.CALIB_SET_SV Or clsCommMC30.CALIB_SET_PREAMP Or _
+                               clsCommMC30.CALIB_SET_CHARGE Or clsCommMC30.CALIB_SET_VBAT, _
+                               vID, vPreAmpGain, vPreAmpOffset, _
                                vChargeGain, vChargeOffset, vVBAT_LVL) Then
                 MessageBox.Show("更新しました")
             Else
