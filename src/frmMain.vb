@@ -56,7 +56,7 @@ Public Class frmMain
 
         ' 122 x 32 is a third of picLcd's 366 x 96, which stretches it with nearest-neighbour
         ' scaling.
-        _bmDisconnect = New Bitmap(122, 32)
+        _bmDisconnect = New Bitmap(clsCommMC30.BMW, clsCommMC30.BMH)
         _penBtn.DashStyle = Drawing2D.DashStyle.Dot
 
         Using gr As Graphics = Graphics.FromImage(_bmDisconnect)
@@ -66,7 +66,7 @@ Public Class frmMain
             st.LineAlignment = StringAlignment.Center
 
             gr.DrawString("Disconnection", New Font(Me.Font.FontFamily, 12), Brushes.Yellow,
-                          New RectangleF(0, 0, 122, 32), st)
+                          New RectangleF(0, 0, clsCommMC30.BMW, clsCommMC30.BMH), st)
         End Using
 
         viewConnect(_comm.IsAck)
@@ -454,11 +454,11 @@ Public Class frmMain
         ' falls at 100 + 41 * 24 = 1084, which is GRID_BOTTOM.
         For i As Integer = 0 To 41
             Dim y As Integer = i * GRID_YSTEP + GRID_TOP
-            gr.DrawLine(Pens.Black, 30, y, e.PageBounds.Right - LINE_PER_PAGE, y)
+            gr.DrawLine(Pens.Black, 30, y, e.PageBounds.Right - 40, y)
         Next
 
         st.LineAlignment = StringAlignment.Center
-        Dim right As Integer = e.PageBounds.Right - LINE_PER_PAGE
+        Dim right As Integer = e.PageBounds.Right - 40
         gr.DrawLine(Pens.Black, 30, GRID_TOP, 30, GRID_BOTTOM)
         gr.DrawString("No.", ft, Brushes.Black, New Rectangle(30, GRID_TOP, 50, GRID_YSTEP), st)
 
@@ -482,7 +482,7 @@ Public Class frmMain
 
         gr.DrawLine(Pens.Black, right, GRID_TOP, right, GRID_BOTTOM)
 
-        For i As Integer = 0 To 39
+        For i As Integer = 0 To LINE_PER_PAGE - 1
             Dim n As Integer = base + i
             If n >= dgv.RowCount Then Exit For
 
