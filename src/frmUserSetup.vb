@@ -1,7 +1,7 @@
 Public Class frmUserSetup
     Public Property comm As clsCommMC30
 
-    Private Sub frmFactSetup_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmUserSetup_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' comm must be set before the form loads. A value outside the expected codes leaves both
         ' buttons of a pair unchecked, and saving then sends that pair's second code.
