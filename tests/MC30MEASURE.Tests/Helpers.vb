@@ -112,11 +112,16 @@ Public Module Ui
         Return True
     End Function
 
-    ''' <summary>Runs act on the next modal form of type T (a message box is a Form on Mono) once it shows.</summary>
-    Public Sub OnModal(Of T As Form)(act As Action(Of T))
+    ''' <summary>
+    ''' Runs act on the next modal form of type T (a message box is a Form on Mono) that match accepts, once
+    ''' it shows and its Load has finished: Mono raises Load inside ShowDialog, after the form is already
+    ''' Modal and Visible, and keeps the end of Load in Form's private field is_loaded.
+    ''' </summary>
+    Public Sub OnModal(Of T As Form)(act As Action(Of T), Optional match As Func(Of T, Boolean) = Nothing)
+        Dim loaded As FieldInfo = GetType(Form).GetField("is_loaded", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim tm As New Timer With {.Interval = 50}
         AddHandler tm.Tick, Sub()
-                                Dim f As T = Application.OpenForms.OfType(Of T).LastOrDefault(Function(m) m.Modal AndAlso m.Visible)
+                                Dim f As T = Application.OpenForms.OfType(Of T).LastOrDefault(Function(m) m.Modal AndAlso m.Visible AndAlso CBool(loaded.GetValue(m)) AndAlso (match Is Nothing OrElse match(m)))
                                 If f Is Nothing Then Exit Sub
                                 tm.Stop()
                                 act(f)
@@ -130,7 +135,7 @@ Public Module Ui
         OnModal(Of Form)(Sub(f)
                              text = CStr(Field(f, "msgbox_text"))
                              f.DialogResult = If(ok, DialogResult.OK, DialogResult.Cancel)
-                         End Sub)
+                         End Sub, Function(f) f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance) IsNot Nothing)
         Return Function() text
     End Function
 
